@@ -361,8 +361,8 @@ Public Class FrmDetail
             'ドライブからタブルックの出力フォルダがあるか確認
             'あればコネクトフラグをＯＮにする
             For Each removable As Management.ManagementObject In New Management.ManagementObjectSearcher("root\CIMV2", strQuery).Get
-                ' DeviceID is a drive name such as "E:", which gives "E:\Android\data\...".
-                Dim FolderTime As String = removable.GetPropertyValue("DeviceID").ToString() & "\Android\data\com.MoveRecImgOut\img_out"
+                ' DeviceID is a drive name such as "E:", which gives "E:/Android/data/...".
+                Dim FolderTime As String = removable.GetPropertyValue("DeviceID").ToString() & "/Android/data/com.MoveRecImgOut/img_out"
                 If IO.Directory.Exists(FolderTime) = True Then
                     ' AllDirectories searches at any depth under img_out, not only direct
                     ' children.
@@ -393,7 +393,7 @@ Public Class FrmDetail
                 ' Runs only when no drive had the newer folder layout. This layout is a date
                 ' folder that must contain a two-digit subfolder.
                 For Each removable As Management.ManagementObject In New Management.ManagementObjectSearcher("root\CIMV2", strQuery).Get
-                    Dim FolderTime As String = removable.GetPropertyValue("DeviceID").ToString() & "\Android\data\com.movementrecorder\img"
+                    Dim FolderTime As String = removable.GetPropertyValue("DeviceID").ToString() & "/Android/data/com.movementrecorder/img"
                     If IO.Directory.Exists(FolderTime) = True Then
                         Dim timeFolders As IEnumerable(Of String) = Directory.EnumerateDirectories(FolderTime, "20??????", SearchOption.AllDirectories)
                         Dim timeCount As Integer = timeFolders.Count

@@ -646,7 +646,7 @@ Public Class FrmMain
 
         Dim strCurrentPath As String = Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location)
 
-        File.Delete(strCurrentPath & "\TABLOOK.DB")
+        File.Delete(strCurrentPath & "/TABLOOK.DB")
 
     End Sub
 
@@ -667,7 +667,7 @@ Public Class FrmMain
             For Each itDisk As ManagementObject In New ManagementObjectSearcher("root\CIMV2", strQuery).Get()
 
                 ' ルートディレクトリ
-                Dim strDir As String = itDisk.GetPropertyValue("DeviceID").ToString() & "\Android\data\com.MoveRecImgOut\img_out"
+                Dim strDir As String = itDisk.GetPropertyValue("DeviceID").ToString() & "/Android/data/com.MoveRecImgOut/img_out"
 
                 ' ファイル名を取得
                 If Directory.Exists(strDir) Then
@@ -716,7 +716,7 @@ Public Class FrmMain
                 For Each itDisk As ManagementObject In New ManagementObjectSearcher("root\CIMV2", strQuery).Get()
 
                     ' ルートディレクトリ
-                    Dim strDir As String = itDisk.GetPropertyValue("DeviceID").ToString() & "\Android\data\com.movementrecorder\img"
+                    Dim strDir As String = itDisk.GetPropertyValue("DeviceID").ToString() & "/Android/data/com.movementrecorder/img"
 
                     ' ファイル名を取得
                     If Directory.Exists(strDir) Then
