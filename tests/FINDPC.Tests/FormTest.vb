@@ -1,0 +1,72 @@
+''' <summary>
+''' What the form tests share: a temporary stick named in FINDPC_REMOVABLE_DRIVES, the folder of
+''' FIND_PC.exe as working folder (TABLOOK.DB is made there), the ja-JP culture, and a timer on the
+''' test thread that closes every message box, keeping its text, and hands an opened FrmDetail to
+''' OnDetail before closing it.
+''' </summary>
+Public MustInherit Class FormTest
+    Implements IDisposable
+
+    Protected Const NEW_LAYOUT As String = "Android/data/com.MoveRecImgOut/img_out/"
+    Protected Const OLD_LAYOUT As String = "Android/data/com.movementrecorder/img/"
+
+    Protected ReadOnly Stick As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+    Protected ReadOnly Messages As New List(Of String)
+    Protected OnDetail As Action(Of Form)
+    Protected Main As FrmMain
+    Private WithEvents mTimer As New Timer With {.Interval = 50}
+
+    Protected Sub New()
+        Environment.CurrentDirectory = Path.GetDirectoryName(GetType(FrmMain).Assembly.Location)
+        Environment.SetEnvironmentVariable("FINDPC_REMOVABLE_DRIVES", Stick)
+    End Sub
+
+    ''' <summary>Writes a small JPEG for each name into the folder under the stick.</summary>
+    Protected Sub AddImages(strFolder As String, ParamArray names() As String)
+        Dim strDir As String = Path.Combine(Stick, strFolder)
+        Directory.CreateDirectory(strDir)
+        For Each strName As String In names
+            Using bmp As New Bitmap(8, 6)
+                bmp.Save(Path.Combine(strDir, strName & ".jpeg"), Imaging.ImageFormat.Jpeg)
+            End Using
+        Next
+    End Sub
+
+    Protected Function ShowMain() As FrmMain
+        Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("ja-JP")
+        mTimer.Start()
+        Main = New FrmMain
+        Main.Show()
+        Return Main
+    End Function
+
+    Protected Shared Function Find(Of T As Control)(frm As Form, strName As String) As T
+        Return CType(frm.Controls.Find(strName, True)(0), T)
+    End Function
+
+    Protected Shared Sub Click(frm As Form, strName As String)
+        Find(Of Button)(frm, strName).PerformClick()
+    End Sub
+
+    Private Sub mTimer_Tick(sender As Object, e As EventArgs) Handles mTimer.Tick
+        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+            Dim fldText As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            If fldText IsNot Nothing Then
+                Messages.Add(fldText.GetValue(frm).ToString())
+                frm.Close()
+            ElseIf TypeOf frm Is FrmDetail AndAlso OnDetail IsNot Nothing Then
+                Dim actDetail As Action(Of Form) = OnDetail
+                OnDetail = Nothing
+                actDetail(frm)
+                frm.Close()
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Main IsNot Nothing AndAlso Not Main.IsDisposed Then Main.Close()
+        mTimer.Dispose()
+        If Directory.Exists(Stick) Then Directory.Delete(Stick, True)
+    End Sub
+
+End Class
