@@ -48,6 +48,18 @@ Public MustInherit Class FormTest
         Find(Of Button)(frm, strName).PerformClick()
     End Sub
 
+    ''' <summary>The captions of the form's thumbnails, in order.</summary>
+    Protected Shared Function Captions(frm As Form) As String()
+        Return Find(Of ListView)(frm, "lvList").Items.Cast(Of ListViewItem).Select(Function(item) item.Text).ToArray()
+    End Function
+
+    ''' <summary>Selects the thumbnail and double-clicks it, as a person would.</summary>
+    Protected Shared Sub DoubleClick(frm As Form, iIndex As Integer)
+        Dim lvList As ListView = Find(Of ListView)(frm, "lvList")
+        lvList.Items(iIndex).Selected = True
+        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(lvList, {EventArgs.Empty})
+    End Sub
+
     Private Sub mTimer_Tick(sender As Object, e As EventArgs) Handles mTimer.Tick
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
             Dim fldText As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)

@@ -1,0 +1,133 @@
+''' <summary>
+''' Jobs 2 to 6: FrmMain's search, paging, opening a minute and closing. The stick holds 45 minutes
+''' of 2021/11/24, 09:00 to 09:44, with a second image in every tenth minute, and one image of the
+''' next day.
+''' </summary>
+Public Class MainTests
+    Inherits FormTest
+
+    Public Sub New()
+        For iMinute As Integer = 0 To 44
+            Dim strName As String = "2021112409" & iMinute.ToString("00")
+            AddImages(NEW_LAYOUT & "2021112409", strName & "0000")
+            If iMinute Mod 10 = 0 Then AddImages(NEW_LAYOUT & "2021112409", strName & "3000")
+        Next
+        AddImages(NEW_LAYOUT & "2021112510", "2021112510000000")
+    End Sub
+
+    ''' <summary>The captions HH:mm of the minutes from 09:iFirst on.</summary>
+    Private Shared Function Minutes(iFirst As Integer, iCount As Integer) As String()
+        Return Enumerable.Range(iFirst, iCount).Select(Function(iMinute) "09:" & iMinute.ToString("00")).ToArray()
+    End Function
+
+    ''' <summary>Starts FrmMain and searches 2021/11/24 from 09:iMinute on.</summary>
+    Private Sub Search(iMinute As Integer)
+        ShowMain()
+        Find(Of DateTimePicker)(Main, "dtpTime").Value = New Date(2021, 11, 24, 9, iMinute, 0)
+        Click(Main, "btnSeach")
+    End Sub
+
+    <Fact>
+    Public Sub Search_ShowsThirtyDistinctMinutes_AndEnablesPaging()
+        Search(0)
+
+        Assert.Empty(Messages)
+        Assert.Equal(Minutes(0, 30), Captions(Main))
+        Assert.Equal("202111240929", Find(Of ListView)(Main, "lvList").Items(29).Tag)
+        Assert.True(Find(Of Button)(Main, "btnLeft").Enabled)
+        Assert.True(Find(Of Button)(Main, "btnRight").Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub Search_WithNoResult_WarnsAndKeepsPage()
+        Search(0)
+        Find(Of DateTimePicker)(Main, "dtpTime").Value = New Date(2021, 11, 24, 23, 0, 0)
+        Click(Main, "btnSeach")
+
+        Assert.Contains("記録画像がありませんでした", Assert.Single(Messages))
+        Assert.Equal(Minutes(0, 30), Captions(Main))
+    End Sub
+
+    <Fact>
+    Public Sub Right_ShowsLaterMinutesOfTheDay_ThenWarnsOnShortPage()
+        Search(0)
+        Click(Main, "btnRight")
+
+        Assert.Equal(Minutes(30, 15), Captions(Main))
+        Click(Main, "btnRight")
+        Assert.Contains("これより後の記録画像はありません", Assert.Single(Messages))
+        Assert.Equal(Minutes(30, 15), Captions(Main))
+    End Sub
+
+    <Fact>
+    Public Sub Right_OnFullLastPage_WarnsAndKeepsPage()
+        Search(15)
+        Click(Main, "btnRight")
+
+        Assert.Contains("これより後の記録画像はありません", Assert.Single(Messages))
+        Assert.Equal(Minutes(15, 30), Captions(Main))
+    End Sub
+
+    <Fact>
+    Public Sub Left_ShowsThirtyMinutesBeforeFirst()
+        Search(40)
+        Click(Main, "btnLeft")
+
+        Assert.Empty(Messages)
+        Assert.Equal(Minutes(10, 30), Captions(Main))
+    End Sub
+
+    <Fact>
+    Public Sub Left_WithFewerThanThirtyEarlier_ShowsFirstOfDay_ThenWarns()
+        Search(15)
+        Click(Main, "btnLeft")
+
+        Assert.Equal(Minutes(0, 30), Captions(Main))
+        Click(Main, "btnLeft")
+        Assert.Contains("これより前の記録画像はありません", Assert.Single(Messages))
+        Assert.Equal(Minutes(0, 30), Captions(Main))
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClick_OpensDetailOwnedByMain_WithImagesFromThatMinute()
+        Dim strOwner As String = Nothing
+        Dim captionsSeen() As String = Nothing
+        OnDetail = Sub(frmDetail)
+                       strOwner = frmDetail.Owner?.Name
+                       captionsSeen = Captions(frmDetail)
+                   End Sub
+        Search(0)
+        DoubleClick(Main, 10)
+
+        Assert.Empty(Messages)
+        Assert.Equal("FrmMain", strOwner)
+        Assert.Equal(30, captionsSeen.Length)
+        Assert.Equal({"09:10:00", "09:10:30", "09:11:00"}, captionsSeen.Take(3))
+        Assert.Equal("09:36:00", captionsSeen.Last())
+    End Sub
+
+    <Fact>
+    Public Sub Close_EndsProgram_AndDeletesIndex()
+        Search(0)
+        Click(Main, "btnClose")
+
+        Assert.True(Main.IsDisposed)
+        Assert.False(File.Exists("TABLOOK.DB"))
+    End Sub
+
+    <Fact>
+    Public Sub Actions_WithStickRemoved_ShowMessage_AndChangeNothing()
+        Search(0)
+        Directory.Delete(Stick, True)
+
+        Click(Main, "btnSeach")
+        Click(Main, "btnRight")
+        Click(Main, "btnLeft")
+        DoubleClick(Main, 0)
+
+        Assert.Equal(4, Messages.Count)
+        Assert.All(Messages, Sub(strMessage) Assert.Contains("USBメモリを接続して下さい", strMessage))
+        Assert.Equal(Minutes(0, 30), Captions(Main))
+    End Sub
+
+End Class
