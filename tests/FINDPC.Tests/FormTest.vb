@@ -1,8 +1,8 @@
 ''' <summary>
 ''' What the form tests share: a temporary stick named in FINDPC_REMOVABLE_DRIVES, the folder of
-''' FIND_PC.exe as working folder (TABLOOK.DB is made there), the ja-JP culture, and a timer on the
-''' test thread that closes every message box, keeping its text, and hands an opened FrmDetail to
-''' OnDetail before closing it.
+''' FIND_PC.exe as working folder (TABLOOK.DB is made there), the ja-JP culture, and two timers on
+''' the test thread: one closes every message box, keeping its text; the other hands an opened
+''' FrmDetail to OnDetail, which must close it, and notes a FrmDetail left open.
 ''' </summary>
 Public MustInherit Class FormTest
     Implements IDisposable
@@ -15,6 +15,7 @@ Public MustInherit Class FormTest
     Protected OnDetail As Action(Of Form)
     Protected Main As FrmMain
     Private WithEvents mTimer As New Timer With {.Interval = 50}
+    Private WithEvents mDetailTimer As New Timer With {.Interval = 50}
 
     Protected Sub New()
         Environment.CurrentDirectory = Path.GetDirectoryName(GetType(FrmMain).Assembly.Location)
@@ -32,9 +33,30 @@ Public MustInherit Class FormTest
         Next
     End Sub
 
+    ''' <summary>
+    ''' Fills the stick with 45 minutes of 2021/11/24, 09:00 to 09:44, a second image at second 30
+    ''' in every tenth minute, and one image of the next day.
+    ''' </summary>
+    Protected Sub AddDay()
+        For iMinute As Integer = 0 To 44
+            Dim strName As String = "2021112409" & iMinute.ToString("00")
+            AddImages(NEW_LAYOUT & "2021112409", strName & "0000")
+            If iMinute Mod 10 = 0 Then AddImages(NEW_LAYOUT & "2021112409", strName & "3000")
+        Next
+        AddImages(NEW_LAYOUT & "2021112510", "2021112510000000")
+    End Sub
+
+    ''' <summary>Starts FrmMain and searches 2021/11/24 from 09:iMinute on.</summary>
+    Protected Sub Search(iMinute As Integer)
+        ShowMain()
+        Find(Of DateTimePicker)(Main, "dtpTime").Value = New Date(2021, 11, 24, 9, iMinute, 0)
+        Click(Main, "btnSeach")
+    End Sub
+
     Protected Function ShowMain() As FrmMain
         Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("ja-JP")
         mTimer.Start()
+        mDetailTimer.Start()
         Main = New FrmMain
         Main.Show()
         Return Main
@@ -66,18 +88,28 @@ Public MustInherit Class FormTest
             If fldText IsNot Nothing Then
                 Messages.Add(fldText.GetValue(frm).ToString())
                 frm.Close()
-            ElseIf TypeOf frm Is FrmDetail AndAlso OnDetail IsNot Nothing Then
-                Dim actDetail As Action(Of Form) = OnDetail
-                OnDetail = Nothing
-                actDetail(frm)
-                frm.Close()
             End If
+        Next
+    End Sub
+
+    Private Sub mDetailTimer_Tick(sender As Object, e As EventArgs) Handles mDetailTimer.Tick
+        For Each frm As FrmDetail In Application.OpenForms.OfType(Of FrmDetail).ToList()
+            Dim actDetail As Action(Of Form) = OnDetail
+            OnDetail = Nothing
+            Try
+                If actDetail Is Nothing Then Throw New Exception("FrmDetail left open")
+                actDetail(frm)
+            Catch ex As Exception
+                Messages.Add(ex.Message)
+                frm.Close()
+            End Try
         Next
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Main IsNot Nothing AndAlso Not Main.IsDisposed Then Main.Close()
         mTimer.Dispose()
+        mDetailTimer.Dispose()
         If Directory.Exists(Stick) Then Directory.Delete(Stick, True)
     End Sub
 

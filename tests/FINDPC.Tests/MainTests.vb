@@ -1,31 +1,17 @@
 ''' <summary>
-''' Jobs 2 to 6: FrmMain's search, paging, opening a minute and closing. The stick holds 45 minutes
-''' of 2021/11/24, 09:00 to 09:44, with a second image in every tenth minute, and one image of the
-''' next day.
+''' Jobs 2 to 6: FrmMain's search, paging, opening a minute and closing, on the stick of AddDay.
 ''' </summary>
 Public Class MainTests
     Inherits FormTest
 
     Public Sub New()
-        For iMinute As Integer = 0 To 44
-            Dim strName As String = "2021112409" & iMinute.ToString("00")
-            AddImages(NEW_LAYOUT & "2021112409", strName & "0000")
-            If iMinute Mod 10 = 0 Then AddImages(NEW_LAYOUT & "2021112409", strName & "3000")
-        Next
-        AddImages(NEW_LAYOUT & "2021112510", "2021112510000000")
+        AddDay()
     End Sub
 
     ''' <summary>The captions HH:mm of the minutes from 09:iFirst on.</summary>
     Private Shared Function Minutes(iFirst As Integer, iCount As Integer) As String()
         Return Enumerable.Range(iFirst, iCount).Select(Function(iMinute) "09:" & iMinute.ToString("00")).ToArray()
     End Function
-
-    ''' <summary>Starts FrmMain and searches 2021/11/24 from 09:iMinute on.</summary>
-    Private Sub Search(iMinute As Integer)
-        ShowMain()
-        Find(Of DateTimePicker)(Main, "dtpTime").Value = New Date(2021, 11, 24, 9, iMinute, 0)
-        Click(Main, "btnSeach")
-    End Sub
 
     <Fact>
     Public Sub Search_ShowsThirtyDistinctMinutes_AndEnablesPaging()
@@ -95,6 +81,7 @@ Public Class MainTests
         OnDetail = Sub(frmDetail)
                        strOwner = frmDetail.Owner?.Name
                        captionsSeen = Captions(frmDetail)
+                       Click(frmDetail, "btnReturn")
                    End Sub
         Search(0)
         DoubleClick(Main, 10)
