@@ -6,6 +6,7 @@ Public Class DetailTests
     Inherits FormTest
 
     Private ReadOnly mlstPages As New List(Of String())
+    Private mstrDate As String
 
     Public Sub New()
         AddDay()
@@ -19,11 +20,12 @@ Public Class DetailTests
 
     ''' <summary>
     ''' Searches from 09:00, double-clicks FrmMain's thumbnail iItem (the minute 09:iItem), then in
-    ''' the detail window clicks each named button in turn, keeping the captions shown at the start
-    ''' and after each click in mlstPages, and returns with 戻る.
+    ''' the detail window clicks each named button in turn, keeping the date label and the captions
+    ''' shown at the start and after each click in mlstPages, and returns with 戻る.
     ''' </summary>
     Private Sub OpenDetail(iItem As Integer, ParamArray buttons() As String)
         OnDetail = Sub(frmDetail)
+                       mstrDate = Find(Of Label)(frmDetail, "lblRecDateTime").Text
                        mlstPages.Add(Captions(frmDetail))
                        For Each strButton As String In buttons
                            Click(frmDetail, strButton)
@@ -37,18 +39,11 @@ Public Class DetailTests
 
     <Fact>
     Public Sub Load_ShowsPassedImages_AndClearsPassedList()
-        Dim strDate As String = Nothing
-        OnDetail = Sub(frmDetail)
-                       mlstPages.Add(Captions(frmDetail))
-                       strDate = Find(Of Label)(frmDetail, "lblRecDateTime").Text
-                       Click(frmDetail, "btnReturn")
-                   End Sub
-        Search(0)
-        DoubleClick(Main, 10)
+        OpenDetail(10)
 
         Assert.Empty(Messages)
         Assert.Equal(Rows(11, 30), mlstPages.Single())
-        Assert.Equal("2021/11/24", strDate)
+        Assert.Equal("2021/11/24", mstrDate)
         Assert.Empty(Main.PassFilesPath)
     End Sub
 
