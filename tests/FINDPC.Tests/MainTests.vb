@@ -35,6 +35,14 @@ Public Class MainTests
     End Sub
 
     <Fact>
+    Public Sub Search_WithUnreadableImage_ShowsError()
+        File.WriteAllText(Path.Combine(Stick, NEW_LAYOUT & "2021112409", "2021112409450000.jpeg"), "no image")
+        Search(45)
+
+        Assert.Contains("記録画像の検索に失敗しました", Assert.Single(Messages))
+    End Sub
+
+    <Fact>
     Public Sub Right_ShowsLaterMinutesOfTheDay_ThenWarnsOnShortPage()
         Search(0)
         Click(Main, "btnRight")
