@@ -53,14 +53,13 @@ Public MustInherit Class FormTest
         Click(Main, "btnSeach")
     End Sub
 
-    Protected Function ShowMain() As FrmMain
+    Protected Sub ShowMain()
         Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("ja-JP")
         mTimer.Start()
         mDetailTimer.Start()
         Main = New FrmMain
         Main.Show()
-        Return Main
-    End Function
+    End Sub
 
     Protected Shared Function Find(Of T As Control)(frm As Form, strName As String) As T
         Return CType(frm.Controls.Find(strName, True)(0), T)
