@@ -56,6 +56,7 @@ Public Class FrmDetail
                 '画像を読込
                 Dim img As Image = Bitmap.FromFile(lstFilesPath(iRowCnt))
                 Dim imgTmp As Image = FncCreateThumbnail(img, imgWidth, imgHeight)
+                img.Dispose()
                 Me.ImageList1.Images.Add(imgTmp)
 
                 '2.3.リストに画像を追加
@@ -193,6 +194,7 @@ Public Class FrmDetail
                 '画像を読込
                 Dim img As Image = Bitmap.FromFile(lstFilesPath(iRowCnt))
                 Dim imgTmp As Image = FncCreateThumbnail(img, iImgWidth, iImgHeight)
+                img.Dispose()
                 Me.ImageList1.Images.Add(imgTmp)
 
                 '画面に表示
@@ -321,6 +323,7 @@ Public Class FrmDetail
                 '画像を読込
                 Dim img As Image = Bitmap.FromFile(lstFilesPath(iRowCnt))
                 Dim imgTmp As Image = FncCreateThumbnail(img, iImgWidth, iImgHeight)
+                img.Dispose()
                 Me.ImageList1.Images.Add(imgTmp)
                 '画面に表示
                 Dim strTime As String = Path.GetFileName(lstFilesPath(iRowCnt)).Substring(8, 6).Insert(2, ":").Insert(5, ":")
@@ -471,7 +474,7 @@ Public Class FrmDetail
         Dim g As Graphics = Graphics.FromImage(canvas)
 
         'canvasを白で塗りつぶす
-        g.FillRectangle(New SolidBrush(Color.White), 0, 0, iWidth, iHeight)
+        g.FillRectangle(Brushes.White, 0, 0, iWidth, iHeight)
 
         '上下左右の余白を考慮し、縮小後の画像の幅と高さを決定する
         Dim scaleW As Double = iWidth / image.Width

@@ -266,6 +266,7 @@ Public Class FrmMain
                 ' back.
                 Dim strFileName As String = Path.GetFileName(lstFilesPath.Item(index)).Substring(0, 12)
                 Dim ImgAfterConversion As Image = FncCreateThumbnail(Img, iFixedWidth, iFixedHeight)
+                Img.Dispose()
 
                 ImageList1.Images.Add(ImgAfterConversion)
 
@@ -453,6 +454,7 @@ Public Class FrmMain
                 Dim Img As Image = Image.FromFile(lstFilesPath.Item(index))
                 Dim strFileName As String = Path.GetFileName(lstFilesPath.Item(index)).Substring(0, 12)
                 Dim ImgAfterConversion As Image = FncCreateThumbnail(Img, iFixedWidth, iFixedHeight)
+                Img.Dispose()
 
                 ImageList1.Images.Add(ImgAfterConversion)
 
@@ -617,6 +619,7 @@ Public Class FrmMain
                 Dim Img As Image = Image.FromFile(lstFilesPath.Item(index))
                 Dim strFileName As String = Path.GetFileName(lstFilesPath.Item(index)).Substring(0, 12)
                 Dim ImgAfterConversion As Image = FncCreateThumbnail(Img, iFixedWidth, iFixedHeight)
+                Img.Dispose()
 
                 ImageList1.Images.Add(ImgAfterConversion)
 
@@ -801,7 +804,7 @@ Public Class FrmMain
         ' Imageオブジェクトの作成
         Dim canvas = New Bitmap(iWidth, iHeight)
         Dim g = Graphics.FromImage(canvas)
-        g.FillRectangle(New SolidBrush(Color.Black), 0, 0, iWidth, iHeight)
+        g.FillRectangle(Brushes.Black, 0, 0, iWidth, iHeight)
 
         ' 幅の拡大率・高さの拡大率を求める
         Dim widthScale As Double = CDbl(iWidth) / image.Width
