@@ -307,6 +307,8 @@ Public Class FrmMain
             ' The selected item's Tag holds its yyyyMMddHHmm key. The query below takes up to 30
             ' rows from that minute on, and does not skip rows within the same minute.
             Dim strFileNameDB As String = lvList.SelectedItems.Item(0).Tag.ToString
+            ' FrmDetail clears the list only when its load succeeds.
+            mlstPassFilesPath.Clear()
 
             Using sqlConnection As New SQLiteConnection("Data Source=TABLOOK.DB")
 

@@ -19,11 +19,20 @@ Public Class DetailTests
     End Function
 
     ''' <summary>
-    ''' Searches from 09:00, double-clicks FrmMain's thumbnail iItem (the minute 09:iItem), then in
-    ''' the detail window clicks each named button in turn, keeping the date label and the captions
-    ''' shown at the start and after each click in mlstPages, and returns with 戻る.
+    ''' Searches from 09:00, then opens the detail window of FrmMain's thumbnail iItem (the minute
+    ''' 09:iItem) as ReopenDetail does.
     ''' </summary>
     Private Sub OpenDetail(iItem As Integer, ParamArray buttons() As String)
+        Search(0)
+        ReopenDetail(iItem, buttons)
+    End Sub
+
+    ''' <summary>
+    ''' Double-clicks FrmMain's shown thumbnail iItem, then in the detail window clicks each named
+    ''' button in turn, keeping the date label and the captions shown at the start and after each
+    ''' click in mlstPages, and returns with 戻る.
+    ''' </summary>
+    Private Sub ReopenDetail(iItem As Integer, ParamArray buttons() As String)
         OnDetail = Sub(frmDetail)
                        mstrDate = Find(Of Label)(frmDetail, "lblRecDateTime").Text
                        mlstPages.Add(Captions(frmDetail))
@@ -33,7 +42,6 @@ Public Class DetailTests
                        Next
                        Click(frmDetail, "btnReturn")
                    End Sub
-        Search(0)
         DoubleClick(Main, iItem)
     End Sub
 
@@ -45,6 +53,18 @@ Public Class DetailTests
         Assert.Equal(Rows(11, 30), mlstPages.Single())
         Assert.Equal("2021/11/24", mstrDate)
         Assert.Empty(Main.PassFilesPath)
+    End Sub
+
+    <Fact>
+    Public Sub Load_AfterFailedLoad_ShowsOnlyTheNextMinuteOpened()
+        File.WriteAllText(Path.Combine(Stick, NEW_LAYOUT & "2021112409", "2021112409052000.jpeg"), "no image")
+        OpenDetail(5)
+
+        Assert.Contains("記録画像の取得に失敗しました", Assert.Single(Messages))
+        mlstPages.Clear()
+        ReopenDetail(20)
+        Assert.Single(Messages)
+        Assert.Equal(Rows(22, 28), mlstPages.Single())
     End Sub
 
     <Fact>
