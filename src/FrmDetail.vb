@@ -8,15 +8,15 @@ Public Class FrmDetail
     Private Const LVM_FIRST As Integer = &H1000
     Private Const LVM_SETICONSPACING As Integer = LVM_FIRST + 53
 
-    Private Const GC_I_MAX_DISPLAY_NUM As Integer = 30      '最大表示数(120472)
+    Private Const GC_I_MAX_DISPLAY_NUM As Integer = 30      '最大表示数
     ''' <summary>
     ''' Must stay within the 256-pixel ImageList limit, like the height below.
     ''' </summary>
-    Private Const GC_I_THUMBNAIL_WIDTH As Integer = 188     'サムネイル幅(142425)
-    Private Const GC_I_THUMBNAIL_HEIGHT As Integer = 141    'サムネイル高さ(108318)
+    Private Const GC_I_THUMBNAIL_WIDTH As Integer = 188     'サムネイル幅
+    Private Const GC_I_THUMBNAIL_HEIGHT As Integer = 141    'サムネイル高さ
 #End Region
 
-#Region "Win32APIの宣言(81999)"
+#Region "Win32APIの宣言"
     Private Declare Function SendMessage Lib "user32.dll" Alias "SendMessage" (ByVal hWnd As IntPtr,
                                                                                ByVal msg As Int32,
                                                                                ByVal wParam As Int32,
@@ -26,12 +26,12 @@ Public Class FrmDetail
 
     '-------------------------------------------------------------------------------------------------------
     '　処理名：フォームロード処理                            【イベント(メイン)】
-    '　機能：開始処理を行う(792213)
-    '　制御：1.呼び出し元のリストから画像パスを取得     (810985)
-    '　　　　2.記録日時ラベルを設定                     (400785)
-    '　　　　3.サムネイル表示形式を設定                 (115871)
-    '　　　　4.サムネイルを生成してリストに表示         (592273)
-    '　備考：なし(877719)
+    '　機能：開始処理を行う
+    '　制御：1.呼び出し元のリストから画像パスを取得
+    '　　　　2.記録日時ラベルを設定
+    '　　　　3.サムネイル表示形式を設定
+    '　　　　4.サムネイルを生成してリストに表示
+    '　備考：なし
     '-------------------------------------------------------------------------------------------------------
     Private Sub Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
@@ -83,12 +83,12 @@ Public Class FrmDetail
 
     '-------------------------------------------------------------------------------------------------------
     '　処理名：リストビューダブルクリック処理                【イベント(リストビュータブ)】
-    '　機能：リストビューダブルクリック処理を行う(127467)
-    '　制御：1.クリックされたサムネイルの画像を表示     (760959)
-    '　備考：なし(877719)
+    '　機能：リストビューダブルクリック処理を行う
+    '　制御：1.クリックされたサムネイルの画像を表示
+    '　備考：なし
     '-------------------------------------------------------------------------------------------------------
     Private Sub lvList_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvList.DoubleClick
-        'USB接続されていない場合は処理終了(517120)
+        'USB接続されていない場合は処理終了
         If Not FncCheckConnectUSB() Then
             Exit Sub
         End If
@@ -100,14 +100,14 @@ Public Class FrmDetail
 
     '-------------------------------------------------------------------------------------------------------
     '　処理名：▶ボタンクリック処理                       【イベント(▶ボタン)】
-    '　機能：▶ボタンクリック処理を行う(924351)
-    '　制御：1.データベースから後続の画像パスを読込む(677462)
-    '　　　　2.現在表示されている画像より後の画像を表示する(873072)
-    '　備考：なし(877719)
+    '　機能：▶ボタンクリック処理を行う
+    '　制御：1.データベースから後続の画像パスを読込む
+    '　　　　2.現在表示されている画像より後の画像を表示する
+    '　備考：なし
     '-------------------------------------------------------------------------------------------------------
     Private Sub btnRight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRight.Click
         Try
-            'USB接続されていない場合は処理終了(517120)
+            'USB接続されていない場合は処理終了
             If Not FncCheckConnectUSB() Then Exit Sub
 
             '1.リスト内のデータ件数が最大表示数未満であれば「これより後の記録画像はありません」と表示し終了
@@ -214,13 +214,13 @@ Public Class FrmDetail
 
     '-------------------------------------------------------------------------------------------------------
     '　処理名：◀ボタンクリック処理                       【イベント(◀ボタン)】
-    '　機能：◀ボタンクリック処理を行う(222587)
-    '　制御：1.現在表示されている画像より前の画像を表示する(603893)
-    '　備考：なし(877719)
+    '　機能：◀ボタンクリック処理を行う
+    '　制御：1.現在表示されている画像より前の画像を表示する
+    '　備考：なし
     '-------------------------------------------------------------------------------------------------------
     Private Sub btnLeft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLeft.Click
         Try
-            'USB接続されていない場合は処理終了(517120)
+            'USB接続されていない場合は処理終了
             If Not FncCheckConnectUSB() Then Exit Sub
 
             '1.現在表示されている画像より前の画像を表示する
@@ -341,16 +341,16 @@ Public Class FrmDetail
 
     '-------------------------------------------------------------------------------------------------------
     '　処理名：戻るボタンクリック処理                            【イベント(ボタン)】
-    '　機能：戻るボタンクリック時の処理を行う(359982)
-    '　制御：1.画面を閉じる  (449718)
-    '　備考：なし(877719)
+    '　機能：戻るボタンクリック時の処理を行う
+    '　制御：1.画面を閉じる
+    '　備考：なし
     '-------------------------------------------------------------------------------------------------------
     Private Sub btnReturn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReturn.Click
         Me.Close()
     End Sub
 
     ''' <summary>
-    ''' USBメモリが接続されていることを確認する関数 (517120)
+    ''' USBメモリが接続されていることを確認する関数
     ''' </summary>
     ''' <returns></returns>
     Private Function FncCheckConnectUSB() As Boolean
@@ -448,7 +448,7 @@ Public Class FrmDetail
     End Function
 
     ''' <summary>
-    ''' ListViewの全てのアイテムの間隔を設定する関数 (264653)
+    ''' ListViewの全てのアイテムの間隔を設定する関数
     ''' </summary>
     ''' <param name="lst">ListView</param>
     ''' <param name="x">アイテム間の横方向サイズ</param>
@@ -461,7 +461,7 @@ Public Class FrmDetail
     End Sub
 
     ''' <summary>
-    ''' Imageからサムネイルを生成する関数 (577877)
+    ''' Imageからサムネイルを生成する関数
     ''' 画像のリサイズ
     ''' </summary>
     ''' <param name="image">画像データ</param>
