@@ -355,7 +355,7 @@ Public Class FrmDetail
     ''' <returns></returns>
     Private Function FncCheckConnectUSB() As Boolean
         Try
-            Dim dtmNow As Date = Now
+            Dim dtmFolder As Date = Now
             ' DriveType 2 is the WMI code for removable disks, so fixed and network drives are not
             ' searched.
             Dim strQuery As String = "SELECT * FROM Win32_LogicalDisk where DriveType='2'"
@@ -365,11 +365,11 @@ Public Class FrmDetail
             'あればコネクトフラグをＯＮにする
             For Each removable As Management.ManagementObject In New Management.ManagementObjectSearcher("root\CIMV2", strQuery).Get
                 ' DeviceID is a drive name such as "E:", which gives "E:/Android/data/...".
-                Dim FolderTime As String = removable.GetPropertyValue("DeviceID").ToString() & "/Android/data/com.MoveRecImgOut/img_out"
-                If IO.Directory.Exists(FolderTime) = True Then
+                Dim outputFolder As String = removable.GetPropertyValue("DeviceID").ToString() & "/Android/data/com.MoveRecImgOut/img_out"
+                If IO.Directory.Exists(outputFolder) = True Then
                     ' AllDirectories searches at any depth under img_out, not only direct
                     ' children.
-                    Dim timeFolders As IEnumerable(Of String) = Directory.EnumerateDirectories(FolderTime, "20????????", SearchOption.AllDirectories)
+                    Dim timeFolders As IEnumerable(Of String) = Directory.EnumerateDirectories(outputFolder, "20????????", SearchOption.AllDirectories)
                     Dim timeCount As Integer = timeFolders.Count
                     If timeCount = 0 Then Continue For
                     Dim strfolder As String
@@ -381,7 +381,7 @@ Public Class FrmDetail
                             strfolder = strfolder.Substring(0, 4) & "/" & strfolder.Substring(4, 2) & "/" & strfolder.Substring(6, 2) & " " & strfolder.Substring(8, 2) & ":00:00"
                             ' One valid hour folder on any removable drive is enough to return
                             ' True.
-                            If Date.TryParse(strfolder, dtmNow) = True Then
+                            If Date.TryParse(strfolder, dtmFolder) = True Then
                                 '時間更新フォルダあり
                                 blUsbConnected = True
                                 Return True
@@ -396,9 +396,9 @@ Public Class FrmDetail
                 ' Runs only when no drive had the newer folder layout. This layout is a date
                 ' folder that must contain a two-digit subfolder.
                 For Each removable As Management.ManagementObject In New Management.ManagementObjectSearcher("root\CIMV2", strQuery).Get
-                    Dim FolderTime As String = removable.GetPropertyValue("DeviceID").ToString() & "/Android/data/com.movementrecorder/img"
-                    If IO.Directory.Exists(FolderTime) = True Then
-                        Dim timeFolders As IEnumerable(Of String) = Directory.EnumerateDirectories(FolderTime, "20??????", SearchOption.AllDirectories)
+                    Dim outputFolder As String = removable.GetPropertyValue("DeviceID").ToString() & "/Android/data/com.movementrecorder/img"
+                    If IO.Directory.Exists(outputFolder) = True Then
+                        Dim timeFolders As IEnumerable(Of String) = Directory.EnumerateDirectories(outputFolder, "20??????", SearchOption.AllDirectories)
                         Dim timeCount As Integer = timeFolders.Count
                         Dim strfolder As String
 
@@ -409,7 +409,7 @@ Public Class FrmDetail
                             If (System.Text.RegularExpressions.Regex.IsMatch(strfolder, "[0-9]{8}$")) Then
                                 'フォルダ検索
                                 strfolder = strfolder.Substring(0, 4) & "/" & strfolder.Substring(4, 2) & "/" & strfolder.Substring(6)
-                                If Date.TryParse(strfolder, dtmNow) = True Then
+                                If Date.TryParse(strfolder, dtmFolder) = True Then
                                     '日付フォルダ直下の記録フォルダを検索
                                     Dim pictureFolders As IEnumerable(Of String) = Directory.EnumerateDirectories(timeFolders(iRowCnt), "??", SearchOption.AllDirectories)
                                     Dim pictureCount As Integer = pictureFolders.Count

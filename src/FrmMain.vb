@@ -38,7 +38,7 @@ Public Class FrmMain
 
         Try
 
-            Dim parrImgFolder() As String = {}
+            Dim parrImgFiles() As String = {}
 
             ' Must run before the loop below, because it fills mlstImgFolder.
             If FncCheckConnectUSB(True) = False Then
@@ -50,14 +50,14 @@ Public Class FrmMain
                 If index = 0 Then
                     ' Names must be "20" followed by 14 characters. Later code reads the first 8
                     ' as yyyyMMdd and the next 4 as HHmm.
-                    parrImgFolder = Directory.GetFiles(mlstImgFolder.Item(index), "20??????????????.jpeg", System.IO.SearchOption.AllDirectories)
+                    parrImgFiles = Directory.GetFiles(mlstImgFolder.Item(index), "20??????????????.jpeg", System.IO.SearchOption.AllDirectories)
                 Else
-                    parrImgFolder = parrImgFolder.Concat(Directory.GetFiles(mlstImgFolder.Item(index), "20??????????????.jpeg", System.IO.SearchOption.AllDirectories)).ToArray()
+                    parrImgFiles = parrImgFiles.Concat(Directory.GetFiles(mlstImgFolder.Item(index), "20??????????????.jpeg", System.IO.SearchOption.AllDirectories)).ToArray()
                 End If
             Next
 
             ' Closes when the folders exist but hold no image whose name matches the pattern.
-            If parrImgFolder.Length = 0 Then
+            If parrImgFiles.Length = 0 Then
                 MessageBox.Show("USBメモリ内に画像が存在しません。" & Environment.NewLine &
                                 "タブルックからUSBメモリに画像を出力して下さい。", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Me.Close()
@@ -92,7 +92,7 @@ Public Class FrmMain
 
                     ' All rows go into one INSERT statement, with a comma before every row but the
                     ' first.
-                    For index As Integer = 0 To parrImgFolder.Length - 1 Step 1
+                    For index As Integer = 0 To parrImgFiles.Length - 1 Step 1
 
                         If index <> 0 Then
                             sbstr.Append(",")
@@ -100,8 +100,8 @@ Public Class FrmMain
 
                         ' Single quotes are doubled so that names and paths can sit inside SQL
                         ' string literals.
-                        sbstr.Append("('" & Path.GetFileName(parrImgFolder(index)).Replace("'", "''") & "',")
-                        sbstr.Append("'" & parrImgFolder(index).Replace("'", "''") & "')")
+                        sbstr.Append("('" & Path.GetFileName(parrImgFiles(index)).Replace("'", "''") & "',")
+                        sbstr.Append("'" & parrImgFiles(index).Replace("'", "''") & "')")
 
                     Next
 
@@ -219,11 +219,11 @@ Public Class FrmMain
 
                         Dim strFileName As String = sqlReader(0).ToString
                         Dim strFilePath As String = sqlReader(1).ToString
-                        Dim strFlieNameInDB As String = strFileName.Substring(0, 12)
+                        Dim strFileNameInDB As String = strFileName.Substring(0, 12)
 
                         ' Rows come sorted by name, so images sharing the same yyyyMMddHHmm prefix
                         ' arrive together. Only the first of each minute is kept as a thumbnail.
-                        If strFlieNameInDB = strFileNameBefore Then
+                        If strFileNameInDB = strFileNameBefore Then
                             Continue While
                         End If
 
@@ -235,7 +235,7 @@ Public Class FrmMain
 
                         lstFilesPath.Add(strFilePath)
 
-                        strFileNameBefore = strFlieNameInDB
+                        strFileNameBefore = strFileNameInDB
 
                     End While
 
@@ -417,9 +417,9 @@ Public Class FrmMain
 
                         Dim strFileName As String = sqlReader(0).ToString
                         Dim strFilePath As String = sqlReader(1).ToString
-                        Dim strFlieNameInDB As String = strFileName.Substring(0, 12)
+                        Dim strFileNameInDB As String = strFileName.Substring(0, 12)
 
-                        If strFlieNameInDB = strFileNameBefore Then
+                        If strFileNameInDB = strFileNameBefore Then
                             Continue While
                         End If
 
@@ -428,7 +428,7 @@ Public Class FrmMain
                         End If
 
                         lstFilesPath.Add(strFilePath)
-                        strFileNameBefore = strFlieNameInDB
+                        strFileNameBefore = strFileNameInDB
 
                     End While
 
@@ -518,14 +518,14 @@ Public Class FrmMain
 
                         Dim strFileName As String = sqlReader(0).ToString
                         Dim strFilePath As String = sqlReader(1).ToString
-                        Dim strFlieNameInDB As String = strFileName.Substring(0, 12)
+                        Dim strFileNameInDB As String = strFileName.Substring(0, 12)
 
-                        If strFlieNameInDB = strFileNameBefore Then
+                        If strFileNameInDB = strFileNameBefore Then
                             Continue While
                         End If
 
                         lstFilesPath.Add(strFilePath)
-                        strFileNameBefore = strFlieNameInDB
+                        strFileNameBefore = strFileNameInDB
 
                     End While
 
@@ -577,9 +577,9 @@ Public Class FrmMain
 
                             Dim strFileName As String = sqlReader(0).ToString
                             Dim strFilePath As String = sqlReader(1).ToString
-                            Dim strFlieNameInDB As String = strFileName.Substring(0, 12)
+                            Dim strFileNameInDB As String = strFileName.Substring(0, 12)
 
-                            If strFlieNameInDB = strFileNameBefore Then
+                            If strFileNameInDB = strFileNameBefore Then
                                 Continue While
                             End If
 
@@ -588,7 +588,7 @@ Public Class FrmMain
                             End If
 
                             lstFilesPath.Add(strFilePath)
-                            strFileNameBefore = strFlieNameInDB
+                            strFileNameBefore = strFileNameInDB
 
                         End While
 
