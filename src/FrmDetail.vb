@@ -164,8 +164,7 @@ Public Class FrmDetail
                     objCmd.Parameters.AddWithValue("@TIME", strTimeStamp.Substring(8, 8))
                     Dim r As SQLiteDataReader = objCmd.ExecuteReader()
                     While r.Read()
-                        Dim strImagePath As String = (r(0).ToString())
-                        lstFilesPath.Add(strImagePath)
+                        lstFilesPath.Add(r(0).ToString())
                     End While
                     r.Close()
                 End Using
@@ -256,8 +255,7 @@ Public Class FrmDetail
                     objCmd.Parameters.AddWithValue("@TIME", strTimeStamp.Substring(8, 8))
                     Dim r As SQLiteDataReader = objCmd.ExecuteReader()
                     While r.Read()
-                        Dim strImagePath As String = (r(0).ToString())
-                        lstFilesPath.Add(strImagePath)
+                        lstFilesPath.Add(r(0).ToString())
                     End While
                     r.Close()
                 End Using
@@ -302,8 +300,7 @@ Public Class FrmDetail
                         objCmd2.Parameters.AddWithValue("@DATE_PREFIX", strTimeStamp.Substring(0, 8) & "%")
                         Dim r As SQLiteDataReader = objCmd2.ExecuteReader()
                         While r.Read()
-                            Dim strImagePath As String = (r(0).ToString())
-                            lstFilesPath.Add(strImagePath)
+                            lstFilesPath.Add(r(0).ToString())
                         End While
                         r.Close()
                     End Using
