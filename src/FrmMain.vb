@@ -284,8 +284,8 @@ Public Class FrmMain
             ' filled the list.
             btnLeft.Enabled = True
             btnRight.Enabled = True
-            btnLeft.BackColor = System.Drawing.Color.FromArgb(CType(CType(6, Byte), Integer), CType(CType(110, Byte), Integer), CType(CType(178, Byte), Integer))
-            btnRight.BackColor = System.Drawing.Color.FromArgb(CType(CType(6, Byte), Integer), CType(CType(110, Byte), Integer), CType(CType(178, Byte), Integer))
+            btnLeft.BackColor = Color.FromArgb(6, 110, 178)
+            btnRight.BackColor = Color.FromArgb(6, 110, 178)
             btnLeft.ForeColor = Color.White
             btnRight.ForeColor = Color.White
 
@@ -693,8 +693,7 @@ Public Class FrmMain
                                 ' 13.
                                 strFolderName = strFolderName.Substring(0, 4) & "/" & strFolderName.Substring(4, 2) & "/" & strFolderName.Substring(6, 2) & " " & strFolderName.Substring(8, 2) & ":00:00"
                                 If Date.TryParse(strFolderName, dtFolder) Then
-                                    If bFirstCfm _
-                                    Then
+                                    If bFirstCfm Then
                                         bFind = True
                                         mlstImgFolder.Add(itDirectories(index))
                                     Else
